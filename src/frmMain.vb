@@ -962,13 +962,13 @@ Public Class frmMain
 
         '画像高さの計算
         'Hour
-        If (intHour <> -1 And Height < bmbuf(Int(intHour / 10)).Height) Then
+        If (intHour <> -1 AndAlso Height < bmbuf(Int(intHour / 10)).Height) Then
             Height = bmbuf(Int(intHour / 10)).Height
         End If
-        If (intHour <> -1 And Height < bmbuf((intHour - (Int(intHour / 10) * 10))).Height) Then
+        If (intHour <> -1 AndAlso Height < bmbuf((intHour - (Int(intHour / 10) * 10))).Height) Then
             Height = bmbuf((intHour - (Int(intHour / 10) * 10))).Height
         End If
-        If (intHour <> -1 And Height < bm.Height) Then
+        If (intHour <> -1 AndAlso Height < bm.Height) Then
             Height = bm.Height
         End If
 
