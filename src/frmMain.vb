@@ -65,8 +65,8 @@ Public Class frmMain
     '動作モード
     Private intMode As Settings.TSWMode
     ''' <summary>
-    ''' intModeOld is set only by the 12h and 24h menu handlers. It is the mode restored after a
-    ''' reset, after alarm input, and on next start.
+    ''' intModeOld is set from the loaded Mode at start and by the 12h and 24h menu handlers. It is
+    ''' the mode restored after a reset, after alarm input, and on next start.
     ''' </summary>
     Private intModeOld As Settings.TSWMode
     '各種変数
@@ -190,8 +190,8 @@ Public Class frmMain
                     inputVal = 9
                 Case System.Windows.Forms.Keys.Enter, System.Windows.Forms.Keys.Return
                     'アラーム終了
-                    setWatchMode(intModeOld)
                     flgAlarm = True
+                    setWatchMode(intModeOld)
 
                     Exit Sub
                 Case System.Windows.Forms.Keys.Escape
@@ -258,6 +258,7 @@ Public Class frmMain
         intAlarmDigit = set_data.AlarmTime
         Me.tmrClock.Start()
         setWatchMode(set_data.Mode)
+        intModeOld = set_data.Mode
         '新規作成のメイン画像描画
         Me.ImageDrawMain()
     End Sub
