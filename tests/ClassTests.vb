@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports TinyStopWatch.SolmeTix.Net
 
 Public Class ClassTests
