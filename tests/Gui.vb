@@ -11,10 +11,11 @@ Imports System.Reflection
 Friend Module Gui
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
-    ''' <summary>Makes a new working folder with a Setting.xml; sounds played are recorded there.</summary>
+    ''' <summary>Makes a new working folder with a Setting.xml; sounds played and clock changes are recorded there.</summary>
     Friend Sub NewFolder(Optional lang As String = "English", Optional mode As Settings.TSWMode = Settings.TSWMode.Watch12hMode, Optional alarm As Integer() = Nothing)
         Environment.CurrentDirectory = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "tsw-" & Guid.NewGuid().ToString())).FullName
         Environment.SetEnvironmentVariable("TSW_PLAYED", Path.GetFullPath("played.raw"))
+        Environment.SetEnvironmentVariable("TSW_CLOCK", Path.GetFullPath("clock.txt"))
         Dim sett As New Settings With {.Lang = lang, .Mode = mode, .NtpUrl = "localhost", .AlarmTime = If(alarm, {0, 0, 0, 0})}
         sett.SettingWrite()
     End Sub

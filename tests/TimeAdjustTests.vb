@@ -1,27 +1,31 @@
-Imports TinyStopWatch.SolmeTix.Net
+Imports System.Globalization
 
 Public Class TimeAdjustTests
     <Fact>
-    Public Sub AdjustClickAsksTheServerAndShowsWhyTheClockStays()
+    Public Sub AdjustClickSetsTheClockFromTheServerAndChimes()
         NewFolder()
         Dim f = Open()
-        ' Mono's runtime refuses to set the clock, and Synchronize shows its own message.
-        Dim text = WithDialog(Sub() Click(f, 15, 72))
-        Assert.StartsWith("日時を変更できませんでした。", text)
-        Assert.True(f.STWMenuTimeDisp12h.Checked)
+        Assert.Null(WithDialog(Sub() Click(f, 15, 72)))
+        Dim lines = File.ReadAllLines("clock.txt")
+        Assert.Equal(2, lines.Length)
+        Assert.Equal("Today " & Date.Now.ToString("yyyy/MM/dd", CultureInfo.InvariantCulture), lines(0))
+        Dim time = Date.ParseExact(lines(1), "'TimeOfDay 'HH:mm:ss", CultureInfo.InvariantCulture)
+        Assert.InRange(time, Date.Now.AddSeconds(-5), Date.Now.AddSeconds(5))
+        Assert.True(WaitFor(Function() Played() = 1, 2000))
+        Assert.Equal(Settings.TSWMode.Watch12hMode, Field(f, "intMode"))
         f.Close()
     End Sub
 
     <Fact>
-    Public Sub LocalServerGivesTheTimeAlsoLateBound()
-        Assert.InRange(getNTP.DoSocketNTPTime("localhost"), Date.Now.AddSeconds(-3), Date.Now.AddSeconds(3))
-        Dim obj As Object = New getNTP
-        Dim late As Date = obj.DoSocketNTPTime("localhost")
-        Assert.InRange(late, Date.Now.AddSeconds(-3), Date.Now.AddSeconds(3))
-    End Sub
-
-    <Fact>
-    Public Sub UnknownServerThrows()
-        Assert.ThrowsAny(Of Net.Sockets.SocketException)(Function() getNTP.DoSocketNTPTime("no-such-host.invalid"))
+    Public Sub AdjustClickWithAnUnknownServerShowsWhyAndLeavesTheClock()
+        NewFolder()
+        Dim sett = Saved()
+        sett.NtpUrl = "no-such-host.invalid"
+        sett.SettingWrite()
+        Dim f = Open()
+        Assert.StartsWith("日時を変更できませんでした。", WithDialog(Sub() Click(f, 15, 72)))
+        Assert.False(File.Exists("clock.txt"))
+        Assert.Equal(0, Played())
+        f.Close()
     End Sub
 End Class
