@@ -14,6 +14,14 @@ Public Class TimeAdjustTests
         Assert.True(WaitFor(Function() Played() = 1, 2000))
         Assert.Equal(Settings.TSWMode.Watch12hMode, Field(f, "intMode"))
         f.Close()
+        ' A server named by an IPv6 address is asked over IPv6.
+        Dim sett = Saved()
+        sett.NtpUrl = "::1"
+        sett.SettingWrite()
+        f = Open()
+        Assert.Null(WithDialog(Sub() Click(f, 15, 72)))
+        Assert.Equal(4, File.ReadAllLines("clock.txt").Length)
+        f.Close()
     End Sub
 
     <Fact>

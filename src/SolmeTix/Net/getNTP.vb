@@ -24,7 +24,7 @@ Namespace SolmeTix.Net
             'サーバーへ接続
             ipHost = Dns.GetHostEntry(server).AddressList(0)
             epHost = New IPEndPoint(ipHost, 123)
-            sock = New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
+            sock = New Socket(ipHost.AddressFamily, SocketType.Dgram, ProtocolType.Udp)
             ' Receive throws after 1000 ms with no reply.
             sock.ReceiveTimeout = 1000
             sock.Connect(epHost)
@@ -35,9 +35,12 @@ Namespace SolmeTix.Net
             End If
 
             '要求を送信して応答を受信
-            sock.Send(sendData)
-            bytesReceived = sock.Receive(recvData)
-            sock.Close()
+            Try
+                sock.Send(sendData)
+                bytesReceived = sock.Receive(recvData)
+            Finally
+                sock.Close()
+            End Try
 
             strResult = "Default　HTML　page　on　" & server & ":" & vbCrLf
             strResult &= ASCII.GetString(recvData, 0, bytesReceived)
