@@ -59,7 +59,7 @@ Public Class ClassTests
     <Fact>
     Public Sub FeedItemsAreReadByColumnName()
         Dim items = New ReadRSS().ReadItems(Feed)
-        Assert.Equal({"TinyClock", "TinyStopWatch", "TinyStopWatch"}, items.Cast(Of Hashtable).Select(Function(h) CStr(h("title"))).ToArray())
+        Assert.Equal({"TinyClock", "TinyStopWatch", "TinyStopWatch", "TinyAlarm"}, items.Cast(Of Hashtable).Select(Function(h) CStr(h("title"))).ToArray())
         Assert.Equal("http://localhost/clock", items(0)("link"))
         Assert.Empty(New ReadRSS().ReadItems(Path.Combine(Path.GetTempPath(), "no-such-feed.xml")))
     End Sub
@@ -69,5 +69,6 @@ Public Class ClassTests
         Dim rss As New ReadRSS
         Assert.Equal("2.1.0", rss.getProjectVersion(Feed, "TinyStopWatch"))
         Assert.Equal("", rss.getProjectVersion(Feed, "TinyTimer"))
+        Assert.Equal("", rss.getProjectVersion(Feed, "TinyAlarm"))
     End Sub
 End Class

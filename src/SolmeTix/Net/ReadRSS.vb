@@ -49,8 +49,9 @@ Namespace SolmeTix.Net
                 ' The first item whose title matches wins. An empty string is returned when none
                 ' matches.
                 If strProject = htItem("title") Then
-                    ' Drops the first 10 characters. A shorter subject throws.
-                    strVersion = htItem("subject").Substring(10)
+                    ' Drops the first 10 characters. A missing or shorter subject gives an empty
+                    ' string.
+                    strVersion = Mid(htItem("subject") & "", 11)
                     Exit For
                 End If
             Next
