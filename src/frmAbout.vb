@@ -58,7 +58,7 @@ Public Class frmAbout
         'メモリDC を作成
         memDC = srhDC.GetHdc
         'GDI の Bitmap を作成 (戻りはハンドル) 
-        memBmp = SrcBmp.GetHbitmap(Color.Black)
+        memBmp = SrcBmp.GetHbitmap(Color.FromArgb(0))
 
         'Bitmap を DCに選択            
         Rslt = SelectObject(memDC, memBmp)

@@ -112,7 +112,7 @@ Public Class frmMain
 
         Dc = ParentGr.GetHdc()
         DstDc = DstGr.GetHdc()
-        m = SrcBmp.GetHbitmap(Color.Black)
+        m = SrcBmp.GetHbitmap(Color.FromArgb(0))
         m2 = SelectObject(DstDc, m)
 
         blend.BlendOp = 0
@@ -201,7 +201,7 @@ Public Class frmMain
                     Exit Sub
                 Case System.Windows.Forms.Keys.Right
                     '次の位置へ
-                    If intInputDigit < 2 Then
+                    If intInputDigit < 3 Then
                         intInputDigit = intInputDigit + 1
                     End If
                     Exit Sub
@@ -737,6 +737,7 @@ Public Class frmMain
                 End If
                 ' During a split the clock modes also reuse the frozen bitmap.
                 If (flgTimerSplit = False) Then
+                    If bmpTimerSplit IsNot Nothing Then bmpTimerSplit.Dispose()
                     bmpTimerSplit = _
                         CreateTimeBitmap(-1, Hour, Minute, Second)
                 End If
@@ -771,6 +772,7 @@ Public Class frmMain
                 Minute = myDate.Minute
                 Hour = myDate.Hour
                 If (flgTimerSplit = False) Then
+                    If bmpTimerSplit IsNot Nothing Then bmpTimerSplit.Dispose()
                     bmpTimerSplit = _
                         CreateTimeBitmap(-1, Hour, Minute, Second)
                 End If
@@ -802,6 +804,7 @@ Public Class frmMain
                 Second = Second - (Minute * 60)
                 Minute = Minute - (Hour * 60)
 
+                If bmpTimerSplit IsNot Nothing Then bmpTimerSplit.Dispose()
                 If (flgTimerSplit = False) Then
                     bmpTimerSplit = _
                         CreateTimeBitmap(Hour, Minute, Second, Millisecond)
@@ -815,6 +818,7 @@ Public Class frmMain
             Case Settings.TSWMode.InputAlarmMode
                 ' Hour is passed as -1, so the alarm's HH lands in the minute slot and its MM in
                 ' the second slot. The blink offsets below depend on that placement.
+                If bmpTimerSplit IsNot Nothing Then bmpTimerSplit.Dispose()
                 bmpTimerSplit = _
                         CreateTimeBitmap(-1, Me.intAlarmDigit(0) * 10 + Me.intAlarmDigit(1), Me.intAlarmDigit(2) * 10 + Me.intAlarmDigit(3), -1)
                 MainGraph.DrawImage(bmpTimerSplit, 55, 40)
@@ -1068,6 +1072,7 @@ Public Class frmMain
             Width = Width + bmbuf2((0 - (Int(0) * 10))).Width
         End If
 
+        graphicBuf.Dispose()
         Return bitmapBuf
 
     End Function

@@ -63,6 +63,8 @@ Public Class MainWindowTests
         Click(f, StartX, ButtonY)
         Pump(200)
         Assert.NotSame(frozen, Field(f, "bmpTimerSplit"))
+        ' The frozen bitmap is released once it is replaced.
+        Assert.Throws(Of ArgumentException)(Function() DirectCast(frozen, Bitmap).Width)
         Assert.True(watch.IsRunning)
         Assert.True(WaitFor(Function() Played() = 3, 2000))
         f.Close()
