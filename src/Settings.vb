@@ -103,14 +103,14 @@ Public Class Settings
 
         Try
             ' 読み込むファイルを開く
-            Dim fs As New System.IO.FileStream( _
+            Using fs As New System.IO.FileStream( _
                 "Setting.xml", System.IO.FileMode.Open)
 
-            ' XMLファイルから読み込み、逆シリアル化する
-            st = DirectCast(xmlSer.Deserialize(fs), Settings)
+                ' XMLファイルから読み込み、逆シリアル化する
+                st = DirectCast(xmlSer.Deserialize(fs), Settings)
 
-            ' ファイルを閉じる
-            fs.Close()
+                ' ファイルを閉じる
+            End Using
 
         Catch
             ' もし例外が発生したら
