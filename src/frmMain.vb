@@ -115,16 +115,16 @@ Public Class frmMain
         m = SrcBmp.GetHbitmap(Color.FromArgb(0))
         m2 = SelectObject(DstDc, m)
 
-        blend.BlendOp = 0
+        blend.BlendOp = AC_SRC_OVER
         blend.BlendFlags = 0
         blend.SourceConstantAlpha = 255
-        blend.AlphaFormat = 1
+        blend.AlphaFormat = AC_SRC_ALPHA
 
-        ' Flag 2 is ULW_ALPHA and AlphaFormat 1 is AC_SRC_ALPHA, so the bitmap's own per-pixel
-        ' alpha shapes the window and the colour key is ignored. The window takes its position
-        ' from Location and its size from the bitmap.
+        ' With ULW_ALPHA and AC_SRC_ALPHA the bitmap's own per-pixel alpha shapes the window and
+        ' the colour key is ignored. The window takes its position from Location and its size
+        ' from the bitmap.
         Dim re As Boolean = UpdateLayeredWindow(Handle, Dc, Location, New Size(SrcBmp.Width, SrcBmp.Height), DstDc, New Point(0, 0), 0, _
-          blend, 2)
+          blend, ULW_ALPHA)
 
         ' The previous bitmap goes back into the DC before m is deleted, because GDI will not
         ' delete a bitmap that is still selected into a DC. The handles are then released in the
