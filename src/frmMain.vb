@@ -927,8 +927,8 @@ Public Class frmMain
             Width = Width + bmbuf(Int(intHour / 10)).Width
             Width = Width + bmbuf((intHour - (Int(intHour / 10) * 10))).Width
         Else
-            Width = Width + bmbuf(Int(0)).Width
-            Width = Width + bmbuf((0 - (Int(0) * 10))).Width
+            Width = Width + bmbuf(0).Width
+            Width = Width + bmbuf(0).Width
         End If
         Width = Width + bm.Width
 
@@ -937,8 +937,8 @@ Public Class frmMain
             Width = Width + bmbuf(Int(intMinute / 10)).Width
             Width = Width + bmbuf((intMinute - (Int(intMinute / 10) * 10))).Width
         Else
-            Width = Width + bmbuf(Int(0)).Width
-            Width = Width + bmbuf((0 - (Int(0) * 10))).Width
+            Width = Width + bmbuf(0).Width
+            Width = Width + bmbuf(0).Width
         End If
         Width = Width + bm.Width
 
@@ -947,8 +947,8 @@ Public Class frmMain
             Width = Width + bmbuf(Int(intSecond / 10)).Width
             Width = Width + bmbuf((intSecond - (Int(intSecond / 10) * 10))).Width
         Else
-            Width = Width + bmbuf(Int(0)).Width
-            Width = Width + bmbuf((0 - (Int(0) * 10))).Width
+            Width = Width + bmbuf(0).Width
+            Width = Width + bmbuf(0).Width
         End If
 
         'Millisecond
@@ -956,8 +956,8 @@ Public Class frmMain
             Width = Width + bmbuf2(Int(intMillisecond / 10)).Width
             Width = Width + bmbuf2(intMillisecond - (Int(intMillisecond / 10) * 10)).Width
         Else
-            Width = Width + bmbuf2(Int(0)).Width
-            Width = Width + bmbuf2(0 - (Int(0) * 10)).Width
+            Width = Width + bmbuf2(0).Width
+            Width = Width + bmbuf2(0).Width
         End If
 
         ' This 5-pixel gap before the small hundredths digits must match the gap added while
@@ -1013,8 +1013,8 @@ Public Class frmMain
             Width = Width + bmbuf((intHour - (Int(intHour / 10) * 10))).Width
 
         Else
-            Width = Width + bmbuf(Int(0)).Width
-            Width = Width + bmbuf((0 - (Int(0) * 10))).Width
+            Width = Width + bmbuf(0).Width
+            Width = Width + bmbuf(0).Width
 
 
         End If
@@ -1037,8 +1037,8 @@ Public Class frmMain
             Width = Width + bmbuf((intMinute - (Int(intMinute / 10) * 10))).Width
 
         Else
-            Width = Width + bmbuf(Int(0)).Width
-            Width = Width + bmbuf((0 - (Int(0) * 10))).Width
+            Width = Width + bmbuf(0).Width
+            Width = Width + bmbuf(0).Width
 
         End If
 
@@ -1056,8 +1056,8 @@ Public Class frmMain
             graphicBuf.DrawImage(bmbuf((intSecond - (Int(intSecond / 10) * 10))), Width, 0)
             Width = Width + bmbuf((intSecond - (Int(intSecond / 10) * 10))).Width
         Else
-            Width = Width + bmbuf(Int(0)).Width
-            Width = Width + bmbuf((0 - (Int(0) * 10))).Width
+            Width = Width + bmbuf(0).Width
+            Width = Width + bmbuf(0).Width
         End If
 
         Width = Width + 5
@@ -1068,8 +1068,8 @@ Public Class frmMain
             graphicBuf.DrawImage(bmbuf2((intMillisecond - (Int(intMillisecond / 10) * 10))), Width, (Height - bmbuf2(intMillisecond - (Int(intMillisecond / 10) * 10)).Height))
             Width = Width + bmbuf2((intMillisecond - (Int(intMillisecond / 10) * 10))).Width
         Else
-            Width = Width + bmbuf2(Int(0)).Width
-            Width = Width + bmbuf2((0 - (Int(0) * 10))).Width
+            Width = Width + bmbuf2(0).Width
+            Width = Width + bmbuf2(0).Width
         End If
 
         graphicBuf.Dispose()
