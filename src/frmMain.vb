@@ -154,8 +154,8 @@ Public Class frmMain
         Dim set_data As Settings
         set_data = Sett.SettingRead
         set_data.Position = Me.Location
-        ' The array is stored as it is and read back at load. It must have four elements for 741
-        ' and 1059.
+        ' The array is stored as it is and read back at load. It must have four elements, because
+        ' the alarm input, its drawing and JustTimeEvent read all four digits.
         set_data.AlarmTime = intAlarmDigit
         set_data.Lang = strSelectLang
         set_data.Mode = intModeOld
@@ -961,7 +961,7 @@ Public Class frmMain
         End If
 
         ' This 5-pixel gap before the small hundredths digits must match the gap added while
-        ' drawing at 964, or the bitmap width will be wrong.
+        ' drawing them below, or the bitmap width will be wrong.
         Width = Width + 5
 
 
