@@ -266,20 +266,15 @@ Public Class frmMain
         Dim setLang As New Language
         Select Case strLang
             Case "Japanese"
-                Dim obj As New Language
-                setLang = obj.getJapanese
+                setLang = setLang.getJapanese
             Case "English"
-                Dim obj As New Language
-                setLang = obj.getEnglish
+                setLang = setLang.getEnglish
             Case "Indonesian"
-                Dim obj As New Language
-                setLang = obj.getIndonesian
+                setLang = setLang.getIndonesian
             Case "Chinese(Traditional)"
-                Dim obj As New Language
-                setLang = obj.getChinese
+                setLang = setLang.getChinese
             Case Else
-                Dim obj As New Language
-                setLang = obj.getJapanese
+                setLang = setLang.getJapanese
                 strLang = "Japanese"
         End Select
 
@@ -626,14 +621,12 @@ Public Class frmMain
 
     End Sub
     Private Sub Synchronize()
-        Dim obj As Object = New SolmeTix.Net.getNTP
         Dim Sett As New Settings
         Dim set_data As Settings
         set_data = Sett.SettingRead
         Dim myDate As Date
         Try
-            ' obj is typed Object, so DoSocketNTPTime is resolved at run time.
-            myDate = obj.DoSocketNTPTime(set_data.NtpUrl)
+            myDate = SolmeTix.Net.getNTP.DoSocketNTPTime(set_data.NtpUrl)
             ' Setting Today and TimeOfDay changes the system clock. Both come from the same reply,
             ' and a refused change is caught below.
             DateAndTime.Today = myDate
@@ -653,7 +646,7 @@ Public Class frmMain
     Private Sub ImageDrawMain()
 
         '初期設定
-        Dim BaseImage As Bitmap = CType(My.Resources.STW_base, Bitmap).Clone
+        Dim BaseImage As Bitmap = My.Resources.STW_base.Clone
         Dim MainGraph As Graphics = System.Drawing.Graphics.FromImage(BaseImage)
 
 
